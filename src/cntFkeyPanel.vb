@@ -1,0 +1,6 @@
+Namespace cntFkeyPanel
+    'ファンクションキーパネル
+    Public Class cntFkeyPanel
+        Inherits UserControl
+    End Class
+End Namespace
