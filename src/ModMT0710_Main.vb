@@ -48,7 +48,7 @@ Module ModMT0710_Main
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer
+    Public gintIni複数起動 As Integer
     Public gstrIniオラクル As String
     Public gstrIniCSV_READ_PATH As String
     Public gstrIniCSV_READ_PATHLast As String
@@ -285,7 +285,7 @@ Module ModMT0710_Main
     ''' </summary>
     <STAThread()> _
     Sub main()
-        Dim fromobj As mFrmMT0710
+        Dim frmobj As mFrmMT0710
         gstrAPL_PATH = Application.StartupPath
         ' The startup path is given to gobjCommDB before pfc共通開始 is called.
         gobjCommDB.mstrPATH = gstrAPL_PATH
@@ -393,7 +393,7 @@ Module ModMT0710_Main
         gintIni端末 = CInt(gobjCommDB.Xml初期設定.Xml端末)     '端末の初期値
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称   '端末名称
         glngIni担当者 = CLng(gobjCommDB.Xml初期設定.Xml担当者) '担当者の初期値
-        gintInt複数起動 = CInt(gobjCommDB.Xml初期設定.Xml複数起動)     '複数起動
+        gintIni複数起動 = CInt(gobjCommDB.Xml初期設定.Xml複数起動)     '複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
@@ -488,9 +488,9 @@ Module ModMT0710_Main
 
 
         'パスワード作成画面実行
-        fromobj = New mFrmMT0710
-        Call fromobj.ShowDialog()
-        fromobj = Nothing
+        frmobj = New mFrmMT0710
+        Call frmobj.ShowDialog()
+        frmobj = Nothing
 
         '最終処理日時作成
         gobjCommDB.Xml初期設定.Xml担当者 = Format$(glngIni担当者, "00000")
