@@ -39,10 +39,6 @@ Module ModMT0710_Main
     '*初期設定値
     '***************************************************************
     Public gintIni会社 As Integer
-    ''' <summary>
-    ''' The initial settings below are filled from the settings file in main, before the main screen
-    ''' opens.
-    ''' </summary>
     Public gintIni店舗 As Integer
     Public gstrIni名称 As String
     Public gintIni端末 As Integer
@@ -88,15 +84,9 @@ Module ModMT0710_Main
     ''' </summary>
     Public gintIni棚卸補正 As Integer               ' 1:バック棚補正値
     Public gstrAPL_PATH As String                   'アプリケーション・パス
-    Public gintSTART_Date As Integer                '期間テキトア
+    Public gintSTART_Date As Integer                '開始日付
     Public gintSTART_Time As Integer
-    ''' <summary>
-    ''' This table starts empty at startup.
-    ''' </summary>
     Public gdtbMain As New DataTable                'Main
-    ''' <summary>
-    ''' The function key panel is created with the module, before main runs.
-    ''' </summary>
     Public gcntFP As New cntFkeyPanel.cntFkeyPanel
 
     Public gintPrintType As Integer                 '出力タイプ
@@ -108,9 +98,6 @@ Module ModMT0710_Main
     '共通汎用テーブル
 
 #Region "ADO"
-    ''' <summary>
-    ''' These tables start empty; nothing in main fills them.
-    ''' </summary>
     Public gdtbTenpo As New DataTable
     Public gdtbDbnri As New DataTable
     Public gdtbBunri As New DataTable
@@ -147,15 +134,8 @@ Module ModMT0710_Main
         Public decTana_Dkei As Decimal
 
     End Structure
-    ''' <summary>
-    ''' This is a single shared row, so each new row overwrites the previous one.
-    ''' </summary>
     Public gItemData As PrintData
 
-    ''' <summary>
-    ''' Array bounds in VB are upper indexes: (30) holds 31 entries, 0 to 30. The same rule applies
-    ''' to every array below.
-    ''' </summary>
     Public gPara基本(30) As Frmモニター明細.mFrmモニター明細.基本項目
     Public gpara取得M(60) As Frmモニター明細.mFrmモニター明細.取得項目
     Public gpara取得T(60) As Frmモニター明細.mFrmモニター明細.取得項目
@@ -223,17 +203,10 @@ Module ModMT0710_Main
         Public mintSizeHeight As Integer
 
     End Structure
-    ''' <summary>
-    ''' The header array has two entries (0 and 1). The radio button array has three, and the
-    ''' command array six.
-    ''' </summary>
     Public gudt帳票ヘッダー項目Data(1) As 帳票ヘッダー項目
     Public gudtラジオボタン項目Data(2) As ラジオボタン項目
     Public gudtチェックボックス項目Data(1) As ラジオボタン項目
     Public gudtCommandData(5) As String
-    ''' <summary>
-    ''' This flag starts as False.
-    ''' </summary>
     Public gblnSaiZeroOff As Boolean = False
     ''' <summary>
     ''' FASTの色設定
@@ -247,9 +220,6 @@ Module ModMT0710_Main
     Public gcolB即印字 As Color = Color.FromArgb(255, 255, 190)
     Public gcolBＰＤＦ As Color = Color.FromArgb(255, 190, 255)
     Public gcolBＣＳＶ As Color = Color.FromArgb(190, 255, 255)
-    ''' <summary>
-    ''' This holds 51 item definitions, indexes 0 to 50.
-    ''' </summary>
     Public gudt項目Data(50) As 項目
     Public Structure 項目
         Public mstrName As String
@@ -275,19 +245,12 @@ Module ModMT0710_Main
     '日付管理
     Public g日付管理 As New cls共通.mCls日付管理
 
-    ''' <summary>
-    ''' Nothing in main sets this handle.
-    ''' </summary>
     Public gHandle As IntPtr
 
-    ''' <summary>
-    ''' Windows Forms dialogs need a single-threaded apartment on the entry thread.
-    ''' </summary>
     <STAThread()> _
     Sub main()
         Dim frmobj As mFrmMT0710
         gstrAPL_PATH = Application.StartupPath
-        ' The startup path is given to gobjCommDB before pfc共通開始 is called.
         gobjCommDB.mstrPATH = gstrAPL_PATH
         ' Startup stops here with only a message box if the common start step fails. No connection
         ' has been opened yet, so there is nothing to close.
@@ -417,11 +380,9 @@ Module ModMT0710_Main
         gintIni下代表示 = CInt(gobjCommDB.Xml初期設定.Xml下代表示)
         gintIniTotalPage = CInt(gobjCommDB.Xml初期設定.XmlTotalPage)
 
-        ' The lock stays 0 when the name master has no company/999/40 row.
         gintSyohnTenpoLock = 0 '初期化
         With gobjSname
             .mudtSNAME(0).mintKAISYA = gintIni会社
-            ' 999 is the main key used for every system flag lookup in this module.
             .mudtSNAME(0).mintMAIN = 999
             .mudtSNAME(0).mlngSUB = 40
             If .fncその他名_get Then
@@ -430,8 +391,6 @@ Module ModMT0710_Main
                 gintSyohnTenpoLock = CInt(.mudtSNAME(0).mdecVALUE1)
             End If
         End With
-        ' gobjSyohn receives the value only after the lookup, so it sees 0 when the row is
-        ' missing.
         gobjSyohn.mintSyohnTenpoLock = gintSyohnTenpoLock
 
         '棚卸Typeと補正値 2003.01.23
@@ -494,7 +453,6 @@ Module ModMT0710_Main
 
         '最終処理日時作成
         gobjCommDB.Xml初期設定.Xml担当者 = Format$(glngIni担当者, "00000")
-        ' The level is written without padding, for example 3 as "3".
         gobjCommDB.Xml初期設定.Xml担当Level = Format(gintIni担当Level, "0")
         gobjCommDB.Xml初期設定.XmlCSV_WRITE_PATHLast = gstrIniCSV_WRITE_PATHLast
 
